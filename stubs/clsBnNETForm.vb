@@ -12,11 +12,22 @@ Namespace ALVEDOR.Basics.Controls.bnNETForm
         Private ReadOnly _progressBar As New ToolStripProgressBar With {.Visible = False}
         Private ReadOnly _progressText As New ToolStripStatusLabel With {.Visible = False}
         Private _statusProgress As enuStatusProgress = enuStatusProgress.stopp
+        Private _geschlossen As Boolean
 
         Public Sub New()
             Dim statusStrip As New StatusStrip
             statusStrip.Items.AddRange({_progressBar, _progressText})
             Controls.Add(statusStrip)
+        End Sub
+
+        Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+            _geschlossen = True
+            MyBase.OnFormClosed(e)
+        End Sub
+
+        ''' <summary>Mono raises Shown even for a window closed in its Load; here, as in .NET, a closed window raises none.</summary>
+        Protected Overrides Sub OnShown(e As EventArgs)
+            If Not _geschlossen Then MyBase.OnShown(e)
         End Sub
 
         ''' <summary>start shows the bar and the text, stopp hides them.</summary>

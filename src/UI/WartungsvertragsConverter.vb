@@ -138,6 +138,8 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
         ' This is set after the bindings exist, so the count reaches the bound label and not just
         ' the config.
         _config.AnzahlVertraegeOhneRechnungstext = _vertragsManager.GetAnzahlVertraegeOhneRechnungstext(_bndWartVertraege.DataSource)
+        ' Mono's binding does not follow PropertyChanged, so the label reads the count anew.
+        lblAnzahlVertraegeOhneRechnungstext.DataBindings("Text").ReadValue()
 
     End Sub
 #End Region
