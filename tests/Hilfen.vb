@@ -12,12 +12,10 @@ Imports ALVEDOR.Wartung.bnNETWartungsvertragsConverter.UI
 ''' A database made from stubs/Wartung.sql with the test's own rows; WARTUNG_DB points at it.
 ''' </summary>
 Friend Module Datenbank
-    Function Neu(ParamArray zeilen() As String) As String
-        Dim pfad As String = Path.GetTempFileName()
-        Environment.SetEnvironmentVariable("WARTUNG_DB", pfad)
+    Sub Neu(ParamArray zeilen() As String)
+        Environment.SetEnvironmentVariable("WARTUNG_DB", Path.GetTempFileName())
         Ausfuehren(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Wartung.sql")) & String.Join(";", zeilen))
-        Return pfad
-    End Function
+    End Sub
 
     Function Wert(sql As String) As Object
         Using verbindung As New SqliteConnection("Data Source=" & Environment.GetEnvironmentVariable("WARTUNG_DB"))
@@ -60,7 +58,7 @@ Friend Module UiThread
 End Module
 
 ''' <summary>
-''' The converter window shown as the host shows it, modal on a UI thread of its own, behind the
+''' The converter window shown as the host shows it, modal on the tests' UI thread, behind the
 ''' refused log-on: its OnLoad raises no Load. A timer answers the message boxes and dialogs in turn
 ''' from Antworten (a DialogResult, or the text for an input dialog; OK when none is left).
 ''' </summary>
@@ -78,7 +76,7 @@ Friend Class TestFenster
 
     Private Sub Beantworten() Handles _zeitgeber.Tick
         For Each dialog As Form In Dialoge()
-            Dim antwort As Object = DialogResult.OK
+            Dim antwort As Object = Nothing
             If Not _antwortJeDialog.TryGetValue(dialog, antwort) Then
                 Dim text As Object = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(dialog)
                 Meldungen.Enqueue(If(text, dialog.Text))
@@ -145,15 +143,11 @@ Friend Class TestFenster
         End Get
     End Property
 
-    Function Auf(Of T)(abfrage As Func(Of T)) As T
-        Return CType(Invoke(abfrage), T)
-    End Function
-
     Sub Klicken(knopf As Button)
         BeginInvoke(Sub() knopf.PerformClick())
     End Sub
 
-    ''' <summary>Closes the window if it is still open and waits for its thread to end.</summary>
+    ''' <summary>Closes the window if it is still open and waits until it has closed.</summary>
     Function Geschlossen() As Boolean
         If Not _geschlossen.IsSet Then BeginInvoke(Sub() Close())
         Return _geschlossen.Wait(10000)

@@ -49,7 +49,7 @@ Public Class JobsTest
                      vertraege.Select(Function(v) $"{v.AnlagenNr}|{v.Nummer}|{v.Betrag.ToString(Globalization.CultureInfo.InvariantCulture)}|{v.RechText}|{v.VertragErweitert}"))
 
         Dim fenster = TestFenster.Oeffnen(DialogResult.No)
-        Assert.Equal("2", fenster.Auf(Function() fenster.lblAnzahlVertraege.Text))
+        Assert.Equal("2", UiThread.Ausfuehren(Function() fenster.lblAnzahlVertraege.Text))
         Assert.True(fenster.Geschlossen())
     End Sub
 
@@ -61,7 +61,7 @@ Public Class JobsTest
         Assert.StartsWith("Achtung es wurden 1 Verträge gefunden, die bereits den Status 'erweitert' haben", fenster.Meldungen(0))
         Assert.StartsWith("Achtung es wurden 1 Verträge gefunden, deren AnlagenNr länger als 12 Stellen ist", fenster.Meldungen(2))
         Assert.True(fenster.Config.DeleteBestehendeErweiterteVertraege)
-        Assert.Equal({"1", "1", "False"}, fenster.Auf(Function() {fenster.lblAnzahlVertraegeMitStatusErweitert.Text, fenster.lblAnzahlVertraegeOhneRechnungstext.Text, fenster.btnKonvertierungStarten.Enabled.ToString()}))
+        Assert.Equal({"1", "1", "False"}, UiThread.Ausfuehren(Function() {fenster.lblAnzahlVertraegeMitStatusErweitert.Text, fenster.lblAnzahlVertraegeOhneRechnungstext.Text, fenster.btnKonvertierungStarten.Enabled.ToString()}))
         Assert.True(fenster.Geschlossen())
     End Sub
 
@@ -70,9 +70,9 @@ Public Class JobsTest
         Datenbank.Neu(ZweiVertraege, ZweiTexte)
         Dim fenster = TestFenster.Oeffnen()
 
-        Assert.True(fenster.Auf(Function() fenster.tbKurztext1.ReadOnly))
-        fenster.Auf(Function() Ankreuzen(fenster, fenster.cbPositionstext))
-        Assert.False(fenster.Auf(Function() fenster.tbKurztext1.ReadOnly Or fenster.tbKurztext2.ReadOnly))
+        Assert.True(UiThread.Ausfuehren(Function() fenster.tbKurztext1.ReadOnly))
+        UiThread.Ausfuehren(Function() Ankreuzen(fenster, fenster.cbPositionstext))
+        Assert.False(UiThread.Ausfuehren(Function() fenster.tbKurztext1.ReadOnly Or fenster.tbKurztext2.ReadOnly))
         Assert.True(fenster.Config.UsePositionstext)
 
         fenster.Klicken(fenster.btnKonvertierungStarten)
@@ -103,7 +103,7 @@ Public Class JobsTest
         fenster.WarteBis(Function() True)
         Assert.Empty(fenster.Meldungen)
 
-        fenster.Auf(Function() Ankreuzen(fenster, fenster.cbZahlungskonditionsnummer))
+        UiThread.Ausfuehren(Function() Ankreuzen(fenster, fenster.cbZahlungskonditionsnummer))
         fenster.Klicken(fenster.btnEditZahlungsKonditionen)
         fenster.WarteBis(Function() fenster.txtKonditionsnummer.Text = "7")
         Assert.Equal({"Zahlungskondition"}, fenster.Meldungen)
@@ -115,7 +115,7 @@ Public Class JobsTest
     Sub KonvertierenNachDatensicherung()
         Datenbank.Neu(ZweiVertraege, ZweiTexte)
         Dim fenster = TestFenster.Oeffnen("7")
-        fenster.Auf(Function() Ankreuzen(fenster, fenster.cbRechnungstext) And Ankreuzen(fenster, fenster.cbZahlungskonditionsnummer))
+        UiThread.Ausfuehren(Function() Ankreuzen(fenster, fenster.cbRechnungstext) And Ankreuzen(fenster, fenster.cbZahlungskonditionsnummer))
         fenster.Klicken(fenster.btnEditZahlungsKonditionen)
         fenster.WarteBis(Function() fenster.txtKonditionsnummer.Text = "7")
 
@@ -123,7 +123,7 @@ Public Class JobsTest
         fenster.Klicken(fenster.btnKonvertierungStarten)
         fenster.WarteBis(Function() Not fenster.btnKonvertierungStarten.Enabled)
         Assert.Equal("Die Datenbank wurde erfolgreich auf die Version 7.8.8 konvertiert.", fenster.Meldungen.Last())
-        Assert.False(fenster.Auf(Function() fenster.cbRechnungstext.Enabled Or fenster.btnEditKostenart.Enabled))
+        Assert.False(UiThread.Ausfuehren(Function() fenster.cbRechnungstext.Enabled Or fenster.btnEditKostenart.Enabled))
         Assert.True(fenster.Geschlossen())
 
         Assert.Equal("A1~V~:A1:999,A2~V~:A2:999", Datenbank.Wert("SELECT group_concat(AuftragsNr || ':' || AnlagenNr || ':' || AngelegtMK) FROM WartAuftraege"))
