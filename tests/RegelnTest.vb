@@ -68,6 +68,17 @@ Public Class RegelnTest
     End Sub
 
     <Fact>
+    Sub VertraegeOhneRechnungstextNurMitRechnungstextEinFehler()
+        Dim config As New ConverterConfig With {.AnzahlVertraegeOhneRechnungstext = 1}
+        Assert.True(config.Valid)
+        config.UseRechnungstext = True
+        Assert.StartsWith("Es wurden leere Vertragstexte festgestellt.", config.Error)
+        Assert.False(config.Valid)
+        config.AnzahlVertraegeOhneRechnungstext = 0
+        Assert.True(config.Valid)
+    End Sub
+
+    <Fact>
     Sub ZaehlerDerGeladenenVertraege()
         Dim vertraege As New List(Of Wartungsvertrag) From {
             New Wartungsvertrag With {.AnlagenNr = "123456789012", .RechText = Nothing},
@@ -98,17 +109,18 @@ Public Class RegelnTest
 
     <Fact>
     Sub ErweiterterVertragWirdErsetztOderUebersprungen()
-        Datenbank.Neu("INSERT INTO WartVertraege (AnlagenNr, Nummer, Betrag) VALUES ('A1', 'V1', 5)", "INSERT INTO WartAuftraege (AuftragsNr, AnlagenNr, Betreff, AngelegtMK) VALUES ('A1~V~', 'A1', 'alt', 999)")
+        Datenbank.Neu("INSERT INTO WartVertraege (AnlagenNr, Nummer, Betrag) VALUES ('A1', 'V1', 5)", "INSERT INTO WartAuftraege (AuftragsNr, AnlagenNr, Betreff, AngelegtMK) VALUES ('A1~V~', 'A1', 'alt', 999)",
+                      "INSERT INTO WartAuftragPos (PosKey, PosProj, PosNr, PosGP) VALUES ('A1~V~          000a', 'A1~V~', '000a', 0), ('A1~V~          001', 'A1~V~', '001', 4)")
         Dim vertrag As New Wartungsvertrag With {.AnlagenNr = "A1", .Nummer = "V1", .Betrag = 5, .Bezeichnung = "neu", .VertragErweitert = True}
 
         Konvertieren(New ConverterConfig With {.UseZahlungskonditionsnummer = True, .Zahlungskonditionsnummer = 3}, vertrag)
         Assert.Equal("alt", Datenbank.Wert("SELECT group_concat(Betreff) FROM WartAuftraege"))
-        Assert.Equal(0L, Datenbank.Wert("SELECT count(*) FROM WartAuftragPos"))
+        Assert.Equal(2L, Datenbank.Wert("SELECT count(*) FROM WartAuftragPos"))
         Assert.Equal(DBNull.Value, Datenbank.Wert("SELECT Kondition FROM WartVertraege"))
 
         Konvertieren(New ConverterConfig With {.DeleteBestehendeErweiterteVertraege = True}, vertrag)
         Assert.Equal("neu", Datenbank.Wert("SELECT group_concat(Betreff) FROM WartAuftraege"))
-        Assert.Equal(1L, Datenbank.Wert("SELECT count(*) FROM WartAuftragPos"))
+        Assert.Equal("001:5.0", Datenbank.Wert("SELECT group_concat(PosNr || ':' || PosGP) FROM WartAuftragPos"))
     End Sub
 
     <Fact>
@@ -129,7 +141,7 @@ Public Class RegelnTest
         Assert.True(fertig.Wait(30000))
         Thread.Sleep(300)
         Assert.Equal(25, bearbeitet)
-        Assert.Equal({36, 76}, fortschritte.OrderBy(Function(p) p))
+        Assert.Equal({40, 80}, fortschritte.OrderBy(Function(p) p))
     End Sub
 
     Private Shared Sub Konvertieren(config As ConverterConfig, vertrag As Wartungsvertrag)

@@ -210,7 +210,7 @@ Namespace Data
         Private Function GetFehlermeldungAnzahlVertraegeOhneRechnungstext(ByVal i As Integer) As String
             If Me.UseRechnungstext Then
                 If i > 0 Then
-                    Return String.Empty
+                    Return My.Resources.Error_VertraegeOhneRechnungstext
                 End If
             End If
 

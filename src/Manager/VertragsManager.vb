@@ -94,11 +94,11 @@ Namespace Manager
                 Dim prozent As Integer
                 While i < _anzahlVertraege
                     converterManager.VertragKonvertieren(_config, _listOfWartVertraege(i))
-                    ' The percentage is taken before i is incremented, so it covers the contracts
-                    ' finished before the current one. With 50 contracts, the 10th gives 9 / 50 *
-                    ' 100 = 18. The Double result is rounded when assigned to Integer.
-                    prozent = i / _anzahlVertraege * 100
+                    ' The percentage is taken after i is incremented, so it covers the contracts
+                    ' finished so far, the current one included. With 50 contracts, the 10th gives
+                    ' 10 / 50 * 100 = 20. The Double result is rounded when assigned to Integer.
                     i += 1
+                    prozent = i / _anzahlVertraege * 100
                     _anzahlVertraegeBearbeitet = i
                     ' Only every tenth contract is reported. A final batch of fewer than ten gives
                     ' no report, and fewer than ten contracts give none at all.
