@@ -10,9 +10,12 @@ Imports ALVEDOR.Wartung.bnNETWartungsvertragsConverter.UI
 
 ''' <summary>
 ''' A database made from stubs/Wartung.sql with the test's own rows; WARTUNG_DB points at it.
+''' The previous test's database is deleted, so a run leaves only its last one behind.
 ''' </summary>
 Friend Module Datenbank
     Sub Neu(ParamArray zeilen() As String)
+        Dim vorige As String = Environment.GetEnvironmentVariable("WARTUNG_DB")
+        If vorige IsNot Nothing Then File.Delete(vorige)
         Environment.SetEnvironmentVariable("WARTUNG_DB", Path.GetTempFileName())
         Ausfuehren(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Wartung.sql")) & String.Join(";", zeilen))
     End Sub
