@@ -18,7 +18,8 @@ Public Class BnNETWartungsvertragsConverter : Implements ALVEDOR.Common.bnNETBas
                 ' is not disposed on closing, so it is released here.
                 WartungsvertragsConverter.Dispose()
             Else
-                WartungsvertragsConverter.ShowDialog()
+                WartungsvertragsConverter._Init = Init
+                WartungsvertragsConverter.Show()
             End If
         Catch ex As Exception
             ' Any exception from creating or showing the form is logged with a hand icon and

@@ -14,7 +14,7 @@ Public MustInherit Class NotifyPropertyChangedBaseClass
         Try
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
         Catch ex As Exception
-
+            ALVEDOR.Basics.bnNETBasis.clsBnNETErrorLog.ErrorLog(ex, "bnNETWartungsvertragsConverter", $"Fehler beim Melden der Änderung von {propertyName}{vbCrLf}{ex.Message}", MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -29,7 +29,7 @@ Public Class RegelnTest
         Console.SetError(log)
         Try
             config.Kostenart = "abc"
-            config("Kostenart").ToString()
+            Assert.Equal("Kostenart ist nicht gültig", config("Kostenart"))
         Finally
             Console.SetError(fehlerAusgabe)
         End Try
@@ -142,6 +142,20 @@ Public Class RegelnTest
         Thread.Sleep(300)
         Assert.Equal(25, bearbeitet)
         Assert.Equal({40, 80}, fortschritte.OrderBy(Function(p) p))
+
+        ' A conversion that throws ends the run with a logged error and no success event.
+        Dim log As New IO.StringWriter
+        Dim fehlerAusgabe = Console.Error
+        Console.SetError(log)
+        Try
+            fertig.Reset()
+            manager.KonvertiereVertragsdaten(New ConverterConfig With {.UseRechnungstext = True}, {New Wartungsvertrag With {.AnlagenNr = "B1"}}.ToList())
+            SpinWait.SpinUntil(Function() log.ToString().Contains("Fehler bei der Konvertierung der Wartungsverträge"), 30000)
+        Finally
+            Console.SetError(fehlerAusgabe)
+        End Try
+        Assert.Contains("Fehler bei der Konvertierung der Wartungsverträge", log.ToString())
+        Assert.False(fertig.IsSet)
     End Sub
 
     Private Shared Sub Konvertieren(config As ConverterConfig, vertrag As Wartungsvertrag)

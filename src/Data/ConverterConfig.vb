@@ -282,6 +282,7 @@ Namespace Data
                 Return String.Empty
             Catch ex As Exception
                 clsBnNETErrorLog.ErrorLog(ex, "bnNETWartungsvertragsConverter", $"Fehler beim Überprüfen der Kostenart{vbCrLf}{ex.Message}", MessageBoxIcon.Error)
+                Return "Kostenart ist nicht gültig"
             End Try
 
             Return String.Empty

@@ -134,7 +134,8 @@ Namespace Manager
         Private Sub TextpositionAnlegen(wartungsvertrag As Data.Wartungsvertrag)
             Dim wartungsauftragsposition As New WartAuftragPos
             Dim positionsManager As New PositionsManager
-            ' Used only to turn RTF into plain text. It is never shown.
+            ' Used only to turn RTF into plain text. It is never shown, and is disposed once the
+            ' position is filled.
             Dim tmpRTB As New System.Windows.Forms.RichTextBox
 
             Dim part1 As String = $"{wartungsvertrag.AnlagenNr}~V~"
@@ -207,6 +208,7 @@ Namespace Manager
                 .PosFunktion = -1
 
             End With
+            tmpRTB.Dispose()
             positionsManager.PositionAnlegen(wartungsauftragsposition, _wartungsDbConnection)
         End Sub
 

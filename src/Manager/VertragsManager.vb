@@ -111,22 +111,23 @@ Namespace Manager
 
         Public Event KonvertierungsFortschritt(fortschrittProzent As Integer, maxProzent As Integer, vertraegeBearbeitet As Integer)
         ''' <summary>
-        ''' The last two event arguments are always 100 and 0.
+        ''' The max argument is always 100; the last one is the number of contracts converted so far.
         ''' </summary>
         Private Sub _worker_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles _worker.ProgressChanged
-            RaiseEvent KonvertierungsFortschritt(CInt(e.UserState), 100, 0)
+            RaiseEvent KonvertierungsFortschritt(CInt(e.UserState), 100, _anzahlVertraegeBearbeitet)
         End Sub
 
         Public Event KonvertierungErfolgreichAbgeschlossen(anzahlVertraegeBearbeitet As Integer)
         ''' <summary>
         ''' The success event is raised only when the run was neither cancelled nor ended by an
-        ''' exception. Otherwise no event is raised.
+        ''' exception. Otherwise no event is raised, and an exception is logged.
         ''' </summary>
         Private Sub _worker_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles _worker.RunWorkerCompleted
             If e.Cancelled Then
                 Exit Sub
             End If
             If e.Error IsNot Nothing Then
+                clsBnNETErrorLog.ErrorLog(e.Error, "bnNETWartungsvertragsConverter", "Fehler bei der Konvertierung der Wartungsverträge" & vbCrLf & e.Error.Message, MessageBoxIcon.Error)
                 Exit Sub
             End If
 

@@ -15,6 +15,7 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
     Private WithEvents _bndWartVertraege As New BindingSource
     Private WithEvents _bndConfig As New BindingSource
     Public Property _Init As New clsBnNETInit
+    Private _abgebrochen As Boolean
     Private Sub ShowWarnmeldungVertragErweitert(dataSource As List(Of Wartungsvertrag))
         Dim anzahlVertraegeErweitert As Integer = _vertragsManager.GetAnzahlErweiterteVertraege(dataSource)
         ' With no extended contracts there is no question and the delete flag keeps its current
@@ -27,7 +28,7 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
 
         Dim warningMsg = String.Format("Achtung es wurden {0} Verträge gefunden, die bereits den Status 'erweitert' haben!! {1}Vorhandene Verträge mit Status erweitert löschen und neu konvertieren?", anzahlVertraegeErweitert, vbCrLf)
         ' The default is No, so pressing Enter keeps existing extended contracts and ignores them.
-        ' Cancel closes the form.
+        ' Cancel closes the form and ends the loading.
         Select Case MessageBox.Show(warningMsg, My.Resources.Resources.Title_Achtung, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button2)
             Case Windows.Forms.DialogResult.Yes
                 MessageBox.Show(My.Resources.Resources.Text_VorhandeneErweiterteVertraegeWerdenGeloescht, My.Resources.Resources.Title_Achtung, MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -38,6 +39,7 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
                 _config.DeleteBestehendeErweiterteVertraege = False
                 Exit Select
             Case Windows.Forms.DialogResult.Cancel
+                _abgebrochen = True
                 Me.Close()
                 Exit Select
         End Select
@@ -134,6 +136,7 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
 
         ' Auswertungen
         ShowWarnmeldungVertragErweitert(_bndWartVertraege.DataSource)
+        If _abgebrochen Then Return
         ShowWarnmeldungAnlagennummerZuLang(_bndWartVertraege.DataSource)
         ' This is set after the bindings exist, so the count reaches the bound label and not just
         ' the config.
