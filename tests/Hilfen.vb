@@ -122,12 +122,11 @@ Friend Class TestFenster
         Return fenster
     End Function
 
-    ''' <summary>Waits until the condition holds on the UI thread with no dialog open, twice in a row with no new message between, or until the window has closed.</summary>
+    ''' <summary>Waits until the condition holds on the UI thread with no dialog open, twice in a row with no new message between.</summary>
     Sub WarteBis(bedingung As Func(Of Boolean))
         Dim ende As Date = Now.AddSeconds(30)
         Dim stabil As Integer = -1
         Do
-            If _geschlossen.IsSet Then Return
             If Now > ende Then Throw New TimeoutException(String.Join(" | ", Meldungen))
             Thread.Sleep(100)
             Dim anzahl As Integer = Meldungen.Count

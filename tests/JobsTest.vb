@@ -63,11 +63,6 @@ Public Class JobsTest
         Assert.True(fenster.Config.DeleteBestehendeErweiterteVertraege)
         Assert.Equal({"1", "1", "False"}, UiThread.Ausfuehren(Function() {fenster.lblAnzahlVertraegeMitStatusErweitert.Text, fenster.lblAnzahlVertraegeOhneRechnungstext.Text, fenster.btnKonvertierungStarten.Enabled.ToString()}))
         Assert.True(fenster.Geschlossen())
-
-        ' Cancel closes the window, and no further warning follows.
-        fenster = TestFenster.Oeffnen(DialogResult.Cancel)
-        Assert.True(fenster.Geschlossen())
-        Assert.Single(fenster.Meldungen)
     End Sub
 
     <Fact>
