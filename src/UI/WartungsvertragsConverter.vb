@@ -123,7 +123,7 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
 
         _bndConfig.DataSource = _config
 
-        _errorProvider.DataSource = _config
+        errorProvider.DataSource = _config
 
         lblAnzahlVertraege.Text = _bndWartVertraege.Count.ToString()
 
