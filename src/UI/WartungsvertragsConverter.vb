@@ -33,15 +33,12 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
             Case Windows.Forms.DialogResult.Yes
                 MessageBox.Show(My.Resources.Resources.Text_VorhandeneErweiterteVertraegeWerdenGeloescht, My.Resources.Resources.Title_Achtung, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 _config.DeleteBestehendeErweiterteVertraege = True
-                Exit Select
             Case Windows.Forms.DialogResult.No
                 MessageBox.Show(My.Resources.Resources.Text_VorhandeneVertraegeMitStatusErweitertWerdenNichtBeachtet, My.Resources.Resources.Title_Achtung, MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
                 _config.DeleteBestehendeErweiterteVertraege = False
-                Exit Select
             Case Windows.Forms.DialogResult.Cancel
                 _abgebrochen = True
                 Me.Close()
-                Exit Select
         End Select
     End Sub
     Private Sub ShowWarnmeldungAnlagennummerZuLang(dataSource As List(Of Wartungsvertrag))
