@@ -29,12 +29,10 @@ Namespace Manager
 #Region "Each Object"
         Public Function GetAnzahlErweiterteVertraege(dataSource As List(Of Wartungsvertrag)) As Integer
             Dim anzahlErweiterteVertraege As Integer
-            Dim listeOhneVertragsEndDatum As New List(Of Wartungsvertrag)
             For Each vertrag In dataSource
                 If vertrag.VertragErweitert Then
                     anzahlErweiterteVertraege += 1
                 End If
-                listeOhneVertragsEndDatum.Add(vertrag)
             Next
 
             Return anzahlErweiterteVertraege

@@ -239,7 +239,6 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
         Dim nKonditionsNr As Integer
 
         If Integer.TryParse(txtKonditionsnummer.Text, nKonditionsNr) Then
-            nKonditionsNr = CInt(txtKonditionsnummer.Text)
             zk.ShowKonditionen(nKonditionsNr)
         Else
             zk.ShowKonditionen(0)   ' Eine Neuanlage von Zahlungskonditionen ist möglich
@@ -251,7 +250,7 @@ Public Class WartungsvertragsConverter : Inherits bnNETForm.clsBnNETForm
         ' The number reaches both the bound text box and the config, so the config holds it even
         ' before the binding writes it back.
         txtKonditionsnummer.Text = nKonditionsNr
-        _config.Zahlungskonditionsnummer = CInt(txtKonditionsnummer.Text)
+        _config.Zahlungskonditionsnummer = nKonditionsNr
     End Sub
 
 
