@@ -59,14 +59,14 @@ Namespace Manager
             Dim wartungsauftragsposition As New WartAuftragPos
             Dim positionsManager As New PositionsManager
 
-            Dim part1 As String = $"{wartungsvertrag.AnlagenNr}~V~"
+            Dim aufgefuellteAuftragsNr As String = $"{wartungsvertrag.AnlagenNr}~V~"
             ' Pads the order number to 15 characters so the position number follows at a fixed
             ' offset, e.g. "4711~V~" plus 8 spaces, then "001". A longer order number is not cut,
             ' so the offset shifts.
-            part1 = part1.PadRight(15, " "c)
+            aufgefuellteAuftragsNr = aufgefuellteAuftragsNr.PadRight(15, " "c)
 
             With wartungsauftragsposition
-                .PosKey = $"{part1}001"
+                .PosKey = $"{aufgefuellteAuftragsNr}001"
                 .PosProj = wartungsvertrag.Nummer
                 .PosMenge = 1
                 .PosPEinh = 1
@@ -138,11 +138,11 @@ Namespace Manager
             ' position is filled.
             Dim tmpRTB As New System.Windows.Forms.RichTextBox
 
-            Dim part1 As String = $"{wartungsvertrag.AnlagenNr}~V~"
-            part1 = part1.PadRight(15, " "c)
+            Dim aufgefuellteAuftragsNr As String = $"{wartungsvertrag.AnlagenNr}~V~"
+            aufgefuellteAuftragsNr = aufgefuellteAuftragsNr.PadRight(15, " "c)
 
             With wartungsauftragsposition
-                .PosKey = $"{part1}000a"
+                .PosKey = $"{aufgefuellteAuftragsNr}000a"
                 .PosProj = wartungsvertrag.Nummer
 
                 .PosSaNT = 0
