@@ -11,14 +11,13 @@ Public Class BnNETWartungsvertragsConverter : Implements ALVEDOR.Common.bnNETBas
     Public Function ShowWartungsvertragsConverter(bModal As Boolean, ByRef sparam As String, Init As clsBnNETInit) As Boolean
         Try
             Dim WartungsvertragsConverter As New UI.WartungsvertragsConverter
+            WartungsvertragsConverter._Init = Init
             If bModal = True Then
-                WartungsvertragsConverter._Init = Init
                 WartungsvertragsConverter.ShowDialog()
                 ' ShowDialog returns only once the window is closed, and a form shown that way
                 ' is not disposed on closing, so it is released here.
                 WartungsvertragsConverter.Dispose()
             Else
-                WartungsvertragsConverter._Init = Init
                 WartungsvertragsConverter.Show()
             End If
         Catch ex As Exception
